@@ -274,7 +274,8 @@ Public Class frmMainForm
         End Select
     End Sub
 
-    Private Sub tblContent_RowValidated(ByVal sender As Object, ByVal e As System.Windows.Forms.DataGridViewCellEventArgs) Handles tblContent.RowValidated
+    ' Mono's grid raises RowLeave but never RowValidated.
+    Private Sub tblContent_RowValidated(ByVal sender As Object, ByVal e As System.Windows.Forms.DataGridViewCellEventArgs) Handles tblContent.RowValidated, tblContent.RowLeave
         MyDBUpdate()
     End Sub
 
@@ -539,7 +540,7 @@ Public Class frmMainForm
         sDeleteCMD = "DELETE FROM " & sQuotedTable & " WHERE ID=@ID"
         Dim dbcDelete As New OleDbCommand(sDeleteCMD, dbcMyDBConnection)
         With dbcDelete.Parameters
-            .Add("@ID", OleDbType.Integer, 10, "colID")
+            .Add("@ID", OleDbType.Integer, 10, "ID")
         End With
 
         With dbaMyDBAdapter
@@ -563,7 +564,9 @@ Public Class frmMainForm
 
     Private Sub MyDBUpdate()
         Try
-            ' Writes only the rows that the bound DataTable marks as added, changed or deleted.
+            ' Writes only the rows that the bound DataTable marks as added, changed or deleted. The
+            ' grid's row still being edited is committed to the DataTable first.
+            tblContent.BindingContext(tblContent.DataSource).EndCurrentEdit()
             dbaMyDBAdapter.Update(tblContent.DataSource)
         Catch ex As Exception
             Dim iErrorNumber As Integer = Err.Number
@@ -812,7 +815,7 @@ Public Class frmMainForm
     End Sub
 
     Private Sub InitSort()
-        Dim iNumRows As Integer = (tblContent.Rows.Count - 1), iCounter As Integer
+        Dim iNumRows As Integer = tblContent.Rows.Count, iCounter As Integer
         WriteLine("Number of rows I am going to act on: " & iNumRows.ToString)
         For iCounter = 0 To (iNumRows - 1)
             WriteLine("Iteration: " & iCounter.ToString)
@@ -906,7 +909,7 @@ Public Class frmMainForm
     End Sub
 
     Private Sub InitReset()
-        Dim iEnd As Integer = tblContent.Rows.Count - 1, iCounter As Integer
+        Dim iEnd As Integer = tblContent.Rows.Count, iCounter As Integer
         For iCounter = 0 To (iEnd - 1)
             tblContent.Item("colTurn", iCounter).Value = False
         Next
@@ -974,7 +977,7 @@ Public Class frmMainForm
         xmlExport.WriteAttributeString("timestamp", Date.Now.ToString)
         xmlExport.WriteEndElement() 'end exported
         xmlExport.WriteStartElement("gridview")
-        For iRow = 0 To (tblContent.RowCount - 2)
+        For iRow = 0 To (tblContent.RowCount - 1)
             xmlExport.WriteStartElement("row")
             xmlExport.WriteAttributeString("number", iRow.ToString)
             For iCol = 0 To tblContent.ColumnCount - 1

@@ -1,0 +1,5 @@
+''' <summary>
+''' frmSelectEncounter holds one of these; it reaches the database through its own OLE DB objects.
+''' </summary>
+Public Class DataAccess
+End Class
