@@ -374,6 +374,7 @@ Public Class frmMainForm
     Private Function CreateNewTable() As Boolean
         Dim sNewTableCmd As String = String.Empty
         Dim sNewRootCmd As String = String.Empty
+        CreateNewTable = True
 
         Try
             ' Column names match the grid columns' DataPropertyName values so the grid binds to
@@ -407,7 +408,7 @@ Public Class frmMainForm
         End Try
 
         MyDBDisconnect()
-        Return True
+        Return CreateNewTable
     End Function
 
     Private Sub LoadTable()
