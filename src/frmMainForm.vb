@@ -159,7 +159,7 @@ Public Class frmMainForm
             If tblContent.Item("colHPTot", iRow).Value Is Nothing Then Exit Sub
             Dim iChangeVal As Integer, iArmor As Integer, iCurrVal As Integer
             Dim dcHPTot As Decimal = GetTableHPTot(iRow)
-            If tblContent.Item("colName", iRow).Value Is Nothing Then
+            If tblContent.Item("colName", iRow).FormattedValue = "" Then
                 MsgBox("Have you entered a name?", MsgBoxStyle.Critical, "ERROR")
                 Exit Sub
             End If

@@ -155,6 +155,14 @@ Module User
         GetType(DataGridView).GetMethod("ProcessDataGridViewKey", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(grid, {New KeyEventArgs(key)})
     End Sub
 
+    ''' <summary>Lets the windows paint, as they do between a user's clicks.</summary>
+    Public Sub Paint()
+        For i = 1 To 5
+            Application.DoEvents()
+            Thread.Sleep(20)
+        Next
+    End Sub
+
     Public Function Cell(ByVal main As frmMainForm, ByVal iRow As Integer, ByVal sCol As String) As String
         Return main.tblContent.Item(sCol, iRow).Value.ToString
     End Function
