@@ -564,6 +564,8 @@ Public Class frmMainForm
     End Function
 
     Private Sub MyDBUpdate()
+        ' An imported state with no encounter open has no table to write to.
+        If dbaMyDBAdapter Is Nothing Then Exit Sub
         Try
             ' Writes only the rows that the bound DataTable marks as added, changed or deleted. The
             ' grid's row still being edited is committed to the DataTable first.
