@@ -55,17 +55,16 @@ Namespace Global.System.Data.OleDb
         End Sub
     End Class
 
+    ''' <summary>
+    ''' Bound by its place among the command's parameters, as OLE DB binds it, so its name is not kept.
+    ''' </summary>
     Public Class OleDbParameter
-        Public ReadOnly ParameterName As String
         Public ReadOnly OleDbType As OleDbType
-        Public ReadOnly Size As Integer
         Public SourceColumn As String
         Public Value As Object
 
         Public Sub New(ByVal name As String, ByVal dataType As OleDbType, ByVal size As Integer)
-            ParameterName = name
             OleDbType = dataType
-            Me.Size = size
         End Sub
     End Class
 
