@@ -14,10 +14,8 @@ Module Program
     Public ReadOnly Folder As String = Application.StartupPath
     Public ReadOnly Database As String = Path.Combine(Folder, "DnD4e_DM.mdb")
 
-    ''' <summary>Each message box shown, as "caption: text".</summary>
+    ''' <summary>Each message box shown, as "caption: text"; each is answered Yes.</summary>
     Public Messages As New List(Of String)
-    ''' <summary>The button a message box is answered with.</summary>
-    Public MessageReply As DialogResult
     Private ReadOnly Dialogs As New Queue(Of KeyValuePair(Of Type, Action(Of Form)))
 
     ''' <summary>Makes a new database file from the shipped schema.</summary>
@@ -25,16 +23,11 @@ Module Program
         sPath = If(sPath, Database)
         Directory.CreateDirectory(Path.GetDirectoryName(sPath))
         File.Delete(sPath)
-        Using cn As New SqliteConnection("Data Source=" & sPath)
-            cn.Open()
-            Using cmd As New SqliteCommand(File.ReadAllText(Path.Combine(Folder, "DnD4e_DM.sql")), cn)
-                cmd.ExecuteNonQuery()
-            End Using
-        End Using
+        Exec(File.ReadAllText(Path.Combine(Folder, "DnD4e_DM.sql")), sPath)
     End Sub
 
-    Public Sub Exec(ByVal sql As String)
-        Using cn As New SqliteConnection("Data Source=" & Database)
+    Public Sub Exec(ByVal sql As String, Optional ByVal sPath As String = Nothing)
+        Using cn As New SqliteConnection("Data Source=" & If(sPath, Database))
             cn.Open()
             Using cmd As New SqliteCommand(sql, cn)
                 cmd.ExecuteNonQuery()
@@ -76,7 +69,7 @@ Module Program
                                 Dim text = f.GetType().GetField("msgbox_text", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(f)
                                 Messages.Add(f.Text & ": " & CStr(text))
                                 answered(f)
-                                f.DialogResult = MessageReply
+                                f.DialogResult = DialogResult.Yes
                             ElseIf Dialogs.Count > 0 AndAlso Dialogs.Peek().Key Is f.GetType() Then
                                 answered(f)
                                 Try
@@ -105,7 +98,6 @@ Module Program
             End Sub)
         Messages.Clear()
         Dialogs.Clear()
-        MessageReply = DialogResult.Yes
         thread.SetApartmentState(ApartmentState.STA)
         thread.Start()
         If Not thread.Join(60000) Then Throw New TimeoutException("The program did not close.")
