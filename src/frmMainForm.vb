@@ -287,6 +287,8 @@ Public Class frmMainForm
     Private Sub frmMulti_Leave(ByVal sender As System.Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles MyBase.Closing
         ' Saves pending edits when the form closes; with no rows there is nothing to save.
         If tblContent.Rows.Count > 0 Then
+            ' Mono's form does not validate the grid on close, so a cell still in edit is committed here.
+            tblContent.EndEdit()
             MyDBUpdate()
         End If
     End Sub
