@@ -166,9 +166,7 @@ Public Class EncounterTests
                 NewEncounter(main, "Camp")
                 AddCombatant(main, "Goblin")
                 ' The cell is still in edit when Exit is chosen, as a user leaves it.
-                main.tblContent.CurrentCell = main.tblContent.Item("colEffects", 0)
-                main.tblContent.BeginEdit(True)
-                main.tblContent.EditingControl.Text = "Dazed"
+                TypeInCell(main, 0, "colEffects", "Dazed")
                 main.ExitToolStripMenuItem.PerformClick()
             End Sub)
         Assert.Equal("Dazed", Query("SELECT colEffects FROM [tblCamp]").Rows(0)(0))

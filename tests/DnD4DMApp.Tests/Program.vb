@@ -134,11 +134,16 @@ Module User
         main.btnAddRow.PerformClick()
     End Sub
 
-    ''' <summary>Types into a cell and ends the edit, as Enter does.</summary>
-    Public Sub EditCell(ByVal main As frmMainForm, ByVal iRow As Integer, ByVal sCol As String, ByVal sText As String)
+    ''' <summary>Types into a cell and leaves it in edit.</summary>
+    Public Sub TypeInCell(ByVal main As frmMainForm, ByVal iRow As Integer, ByVal sCol As String, ByVal sText As String)
         main.tblContent.CurrentCell = main.tblContent.Item(sCol, iRow)
         main.tblContent.BeginEdit(True)
         main.tblContent.EditingControl.Text = sText
+    End Sub
+
+    ''' <summary>Types into a cell and ends the edit, as Enter does.</summary>
+    Public Sub EditCell(ByVal main As frmMainForm, ByVal iRow As Integer, ByVal sCol As String, ByVal sText As String)
+        TypeInCell(main, iRow, sCol, sText)
         main.tblContent.EndEdit()
     End Sub
 
