@@ -382,15 +382,16 @@ Public Class frmMainForm
             ' Column names match the grid columns' DataPropertyName values so the grid binds to
             ' them. colInit defaults to 0 for rows inserted with only a name.
             sNewTableCmd = "CREATE TABLE " & QuoteTableName(sTABLE) & " (ID autoincrement, colName TEXT(255), colTurn YESNO, colStatus TEXT(255), colHPCurr INT, colHPTot INT, colHPChange INT, colEffects TEXT(255), colInit DECIMAL(18, 2) DEFAULT 0,  CONSTRAINT id_pk PRIMARY KEY(ID));"
-            ' ActionQuery shows its own error and returns 0 rather than throwing, so the Catch
-            ' below only sees errors such as a refused table name.
-            ActionQuery(sNewTableCmd)
+            ' ActionQuery shows its own error and returns Nothing rather than throwing, so the
+            ' Catch below only sees errors such as a refused table name. A table that was not
+            ' made is neither loaded nor recorded in the encounter index.
+            If ActionQuery(sNewTableCmd) Is Nothing Then Return False
             LoadTable()
         Catch ex As Exception
             Dim iErrorNumber As Integer = Err.Number
             MsgBox("[ " & iErrorNumber & " ] " & Err.Description, MsgBoxStyle.Critical, "INSERT Error")
             MsgBox("Query: " & sNewTableCmd)
-            CreateNewTable = False
+            Return False
         End Try
 
         Try
@@ -481,11 +482,11 @@ Public Class frmMainForm
     End Sub
 
     ''' <summary>
-    ''' Opens, runs and closes. Returns the rows affected, or 0 when the command fails, after
-    ''' showing the error.
+    ''' Opens, runs and closes. Returns the rows affected, or Nothing when the command fails,
+    ''' after showing the error.
     ''' </summary>
-    Function ActionQuery(ByVal sQuery) As Integer
-        Dim rows As Integer
+    Function ActionQuery(ByVal sQuery) As Integer?
+        Dim rows As Integer?
         MyDBConnect()
         Try
             Dim dbcSQLCmd As New OleDbCommand(sQuery, dbcMyDBConnection)
@@ -690,22 +691,35 @@ Public Class frmMainForm
     End Sub
 
     Private Sub btnMiscHPChangeDamage_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnMiscHPChangeDamage.Click
-        ' The target is the row of the first selected cell.
+        ' The target is the row of the first selected cell; with no cell selected there is none.
+        If tblContent.SelectedCells.Count = 0 Then Exit Sub
         Dim iRow As Integer = tblContent.SelectedCells(0).RowIndex
         If Not String.IsNullOrEmpty(tbxMiscHPChange.Text) Then
             ' The text must convert with CInt, and fractions round to even: 2.5 becomes 2 and 3.5
-            ' becomes 4. A value of 0 makes CalculateHPCurr use the row's HP Change cell instead.
-            Dim iDamage As Integer = CInt(tbxMiscHPChange.Text)
-            CalculateHPCurr(iRow, iDamage, False, False)
+            ' becomes 4. Text that does not convert is reported and changes nothing. A value of 0
+            ' makes CalculateHPCurr use the row's HP Change cell instead.
+            Try
+                Dim iDamage As Integer = CInt(tbxMiscHPChange.Text)
+                CalculateHPCurr(iRow, iDamage, False, False)
+            Catch ex As Exception
+                Dim iErrorNumber As Integer = Err.Number
+                MsgBox("[ " & iErrorNumber & " ] " & Err.Description, MsgBoxStyle.Critical, "HP Change Error")
+            End Try
         End If
     End Sub
 
     Private Sub btnMiscHPChangeHeal_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnMiscHPChangeHeal.Click
+        If tblContent.SelectedCells.Count = 0 Then Exit Sub
         Dim iRow As Integer = tblContent.SelectedCells(0).RowIndex
         If Not String.IsNullOrEmpty(tbxMiscHPChange.Text) Then
             ' Healing is sent as a negative change.
-            Dim iHealing As Integer = 0 - CInt(tbxMiscHPChange.Text)
-            CalculateHPCurr(iRow, iHealing, False, False)
+            Try
+                Dim iHealing As Integer = 0 - CInt(tbxMiscHPChange.Text)
+                CalculateHPCurr(iRow, iHealing, False, False)
+            Catch ex As Exception
+                Dim iErrorNumber As Integer = Err.Number
+                MsgBox("[ " & iErrorNumber & " ] " & Err.Description, MsgBoxStyle.Critical, "HP Change Error")
+            End Try
         End If
     End Sub
 
@@ -901,8 +915,8 @@ Public Class frmMainForm
         If tblContent.Rows(iNextCounter).Displayed = False Then
             If iNextCounter > iCounter Then
                 ' Scrolls so the row ten above the new turn is at the top, which leaves the new
-                ' row near the bottom. This needs iNextCounter to be at least 10.
-                tblContent.FirstDisplayedCell = tblContent.Item(1, iNextCounter - 10)
+                ' row near the bottom. Within the first ten rows, the first row is at the top.
+                tblContent.FirstDisplayedCell = tblContent.Item(1, Math.Max(0, iNextCounter - 10))
             Else
                 ' A wrap back to the start scrolls to the top.
                 tblContent.FirstDisplayedCell = tblContent.Item(1, 0)
@@ -922,12 +936,11 @@ Public Class frmMainForm
 
     Private Sub InitEnd()
         If bInitStarted Then
-            btnInitStart.Text = "Init Start"
-            btnInitNext.Enabled = False
-            btnInitEnd.Enabled = False
-
             Dim dlgResult = MsgBox("Are you sure you want to end initiative?", MsgBoxStyle.YesNo, "Confirmation Required")
             If dlgResult = MsgBoxResult.Yes Then
+                btnInitStart.Text = "Init Start"
+                btnInitNext.Enabled = False
+                btnInitEnd.Enabled = False
                 InitReset()
                 bInitStarted = False
                 HistoryEcho("Initiative Ended")

@@ -108,7 +108,8 @@ Public Class frmNewCharacter
             End If
         Catch ex As Exception
             Dim iErrNum As Integer = Err.Number
-            AddCharacter = "[ " & iErrNum & " ] " & Err.Description & vbCrLf & "Type: " & ex.Data.ToString
+            AddCharacter = "[ " & iErrNum & " ] " & Err.Description & vbCrLf & "Type: " & ex.GetType.ToString
+            frmMainForm.MyDBDisconnect()
         End Try
     End Function
 

@@ -70,9 +70,9 @@ Public Class frmSelectEncounter
                 ' Columns are read by position from SELECT *: 1 is the encounter's table name, and
                 ' 2 to 4 are the created, accessed and modified dates.
                 Dim str As String = dr(1).ToString
-                ' Every "tbl" is removed and every underscore becomes a space, so
+                ' The leading "tbl" is removed and every underscore becomes a space, so
                 ' "tblGoblin_Ambush" shows as "Goblin Ambush".
-                str = str.Replace("tbl", "")
+                If str.StartsWith("tbl") Then str = str.Substring(3)
                 str = str.Replace("_", " ")
                 lvEncounters.Items.Add(str)
 

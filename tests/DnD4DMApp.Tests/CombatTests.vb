@@ -18,9 +18,14 @@ Public Class CombatTests
         RunProgram({},
             Sub(main)
                 NewEncounter(main, "Camp")
+                ' With no row to take it, a change does nothing.
+                main.tbxMiscHPChange.Text = "3"
+                main.btnMiscHPChangeDamage.PerformClick()
                 AddCombatant(main, "Goblin")
                 EditCell(main, 0, "colHPTot", "25")
                 EditCell(main, 0, "colInit", "7")
+                HPBox(main, 0, "many", main.btnMiscHPChangeDamage)
+                Assert.Equal("25", Cell(main, 0, "colHPCurr"))
                 EditCell(main, 0, "colHPChange", "12")
                 Assert.Equal({"13", ""}, {Cell(main, 0, "colHPCurr"), Cell(main, 0, "colStatus")})
                 Assert.Equal("Goblin took 12 damage.", History(main)(0))
@@ -38,7 +43,7 @@ Public Class CombatTests
             End Sub)
         Dim row As DataRow = Query("SELECT * FROM [tblCamp]").Rows(0)
         Assert.Equal({"5", "Bloodied!"}, {row("colHPCurr").ToString, row("colStatus").ToString})
-        Assert.Empty(Messages)
+        Assert.StartsWith("HP Change Error: ", Assert.Single(Messages))
     End Sub
 
     <Fact>
@@ -102,6 +107,17 @@ Public Class CombatTests
                 Assert.Equal("----", turns())
                 Assert.Equal("Initiative Ended", History(main)(0))
                 Assert.False(main.btnInitNext.Enabled)
+
+                ' The tenth row is out of view; the turn reaches it.
+                For i = 4 To 10
+                    AddCombatant(main, "Rat " & i)
+                    EditCell(main, i, "colInit", "1")
+                Next
+                click(main.StartToolStripMenuItem)
+                For i = 1 To 9
+                    click(main.NextToolStripMenuItem)
+                Next
+                Assert.Equal("---------T-", turns())
             End Sub)
         Assert.Equal({"Confirmation Required: Initiative has already started!", "Confirmation Required: Are you sure you want to end initiative?"}, Messages.Select(Function(m) m.Split(ChrW(13))(0)))
     End Sub

@@ -34,7 +34,10 @@ Public Class EncounterTests
                 Assert.Equal(0, main.tblContent.Rows.Count)
                 Assert.True(main.btnAddRow.Enabled And main.btnInitStart.Enabled And main.InitToolStripMenuItem.Enabled)
                 Assert.False(main.tbxMiscHPChange.ReadOnly)
+                NewEncounter(main, "Goblin Ambush")
+                Assert.StartsWith("Something went wrong", main.tbxHistory.Text)
             End Sub)
+        Assert.Contains("already exists", Assert.Single(Messages))
         Dim row As DataRow = Query("SELECT * FROM tblEncounters").Rows.Cast(Of DataRow).Single()
         Assert.Equal("tblGoblin_Ambush", row("TableName"))
         For Each sDate In {"DateCreated", "LastAccessed", "LastModified"}
@@ -69,6 +72,7 @@ Public Class EncounterTests
                 Assert.False(main.btnAddRow.Enabled)
             End Sub)
         Assert.Contains(Messages, Function(m) m.Contains("Invalid table name: tblBad.Name"))
+        Assert.Empty(Query("SELECT * FROM tblEncounters").Rows)
         Assert.Equal(0, Query("SELECT * FROM sqlite_master WHERE name LIKE 'tblBad%'").Rows.Count)
     End Sub
 
