@@ -754,6 +754,9 @@ Public Class frmMainForm
     End Sub
 
     Private Sub NewToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles NewToolStripMenuItem.Click
+        ' Pending grid edits are saved first, while the adapter and sTABLE still name the encounter
+        ' shown; the dialogs set sTABLE and LoadTable replaces the adapter.
+        MyDBUpdate()
         cfNewEnc = New frmNewEncounter
         AddHandler cfNewEnc.ValueUpdated, AddressOf NewEncValue
         Dim dlgResult As DialogResult = cfNewEnc.ShowDialog
@@ -771,6 +774,7 @@ Public Class frmMainForm
     End Sub
 
     Private Sub OpenToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles OpenToolStripMenuItem.Click
+        MyDBUpdate()
         Dim dlgResult As DialogResult = frmSelectEncounter.ShowDialog()
         If dlgResult = DialogResult.OK Then
             LoadTable()
@@ -848,6 +852,8 @@ Public Class frmMainForm
     End Sub
 
     Private Sub InitStart()
+        ' An empty encounter has no one to give the first turn to.
+        If tblContent.Rows.Count = 0 Then Exit Sub
         ' A backup of the grid is written before sorting, to the relative file name in sBACKUP, so
         ' it lands in the current directory.
         Export(sBACKUP)
@@ -877,9 +883,8 @@ Public Class frmMainForm
 
     ''' <summary>
     ''' Moves the turn marker to the next row with initiative above zero, wrapping past the last row
-    ''' to row 0. Rows with zero initiative, which includes every dead row, are passed over. At
-    ''' least one row must have Turn set and one must have positive initiative. Otherwise the outer
-    ''' search runs off the end of the grid, or the inner loop never stops.
+    ''' to row 0. Rows with zero initiative, which includes every dead row, are passed over. With no
+    ''' row holding the turn nothing moves, and with no other row above zero the turn stays put.
     ''' </summary>
     Private Sub InitNext()
         ' Sorting first makes "next" follow the current initiative order, even if values were
@@ -889,7 +894,9 @@ Public Class frmMainForm
         Dim iCounter As Integer = 0, iNextCounter As Integer
 
         While bFound = False
-            If tblContent.Item("colTurn", iCounter).Value = True Then
+            If iCounter = iLastRow Then Exit Sub
+            ' A row never given a turn holds DBNull.
+            If True.Equals(tblContent.Item("colTurn", iCounter).Value) Then
                 tblContent.Item("colTurn", iCounter).Value = False
                 If (iCounter + 1) < iLastRow Then
                     iNextCounter = iCounter + 1
@@ -898,7 +905,7 @@ Public Class frmMainForm
                 End If
 
                 Do Until bFound
-                    If tblContent.Item("colInit", iNextCounter).Value > 0 Then
+                    If tblContent.Item("colInit", iNextCounter).Value > 0 Or iNextCounter = iCounter Then
                         tblContent.Item("colTurn", iNextCounter).Value = True
                         bFound = True
                     ElseIf (iNextCounter + 1) >= iLastRow Then

@@ -121,4 +121,27 @@ Public Class CombatTests
             End Sub)
         Assert.Equal({"Confirmation Required: Initiative has already started!", "Confirmation Required: Are you sure you want to end initiative?"}, Messages.Select(Function(m) m.Split(ChrW(13))(0)))
     End Sub
+
+    <Fact>
+    Public Sub InitiativeWithNoTurnToGiveLeavesItWhereItIs()
+        FreshDatabase()
+        RunProgram({},
+            Sub(main)
+                NewEncounter(main, "Camp")
+                main.StartToolStripMenuItem.PerformClick()
+                Assert.False(main.btnInitNext.Enabled)
+                AddCombatant(main, "Goblin")
+                AddCombatant(main, "Orc")
+                main.StartToolStripMenuItem.PerformClick()
+                ' No initiative above 0: the turn stays.
+                main.NextToolStripMenuItem.PerformClick()
+                Assert.Equal(True, main.tblContent.Item("colTurn", 0).Value)
+                ' Another encounter holds no turn: its rows were never given one.
+                NewEncounter(main, "Ambush")
+                AddCombatant(main, "Rat")
+                main.NextToolStripMenuItem.PerformClick()
+                Assert.Equal("", Cell(main, 0, "colTurn"))
+            End Sub)
+        Assert.Empty(Messages)
+    End Sub
 End Class

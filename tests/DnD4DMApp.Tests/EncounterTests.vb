@@ -116,7 +116,12 @@ Public Class EncounterTests
                 OpenEncounter(main, "Goblin Ambush")
                 Assert.Equal("Goblin", Cell(main, 0, "colName"))
                 Assert.True(main.btnAddRow.Enabled)
+                ' An edit still on its row when another encounter is opened is saved to its own table.
+                EditCell(main, 0, "colEffects", "Prone")
+                OpenEncounter(main, "Camp")
             End Sub)
+        Assert.Equal("Prone", Query("SELECT colEffects FROM [tblGoblin_Ambush]").Rows(0)(0))
+        Assert.Empty(Messages)
         Assert.NotEqual("1/1/2001 1:00:00 AM", Query("SELECT LastAccessed FROM tblEncounters WHERE TableName='tblGoblin_Ambush'").Rows(0)(0))
     End Sub
 
