@@ -36,7 +36,7 @@ Public Class frmMainForm
         sTempString = e.NewValue
     End Sub
 
-    Private Sub frmMulti_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
+    Private Sub frmMainForm_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         HowTo("How to Use this software:")
         HowTo("Setup:")
         HowTo("1. Enter the character/monster names.")
@@ -157,7 +157,7 @@ Public Class frmMainForm
     Private Sub CalculateHPCurr(ByVal iRow As Integer, ByVal chgVal As Integer, ByVal undo As Boolean, ByVal redo As Boolean)
         Try
             If tblContent.Item("colHPTot", iRow).Value Is Nothing Then Exit Sub
-            Dim iChangeVal As Integer, iArmor As Integer, iCurrVal As Integer
+            Dim iChangeVal As Integer, iBloodied As Integer, iCurrVal As Integer
             Dim dcHPTot As Decimal = GetTableHPTot(iRow)
             If tblContent.Item("colName", iRow).FormattedValue = "" Then
                 MsgBox("Have you entered a name?", MsgBoxStyle.Critical, "ERROR")
@@ -167,7 +167,7 @@ Public Class frmMainForm
 
             ' Half of total HP, rounded down, is the bloodied line. A total of 25 gives 12, so 12
             ' HP or less counts as bloodied.
-            iArmor = Math.Floor(dcHPTot / 2)
+            iBloodied = Math.Floor(dcHPTot / 2)
             iCurrVal = GetTableHPCurr(iRow)
             If chgVal <> 0 Then
                 iChangeVal = chgVal
@@ -198,12 +198,12 @@ Public Class frmMainForm
                 If iCurrVal > 0 And GetTableStatus(iRow) = "Dead!!!" Then
                     SetTableStatus(iRow, String.Empty)
                 End If
-                If iCurrVal > iArmor And GetTableStatus(iRow) = "Bloodied!" Then
+                If iCurrVal > iBloodied And GetTableStatus(iRow) = "Bloodied!" Then
                     SetTableStatus(iRow, String.Empty)
                     HistoryEcho(sName & " is no longer bloodied.")
                 End If
 
-                If iCurrVal <= iArmor And GetTableStatus(iRow) <> "Bloodied!" Then
+                If iCurrVal <= iBloodied And GetTableStatus(iRow) <> "Bloodied!" Then
                     SetTableStatus(iRow, "Bloodied!")
                     HistoryEcho(sName & " is now bloodied!")
                 End If
@@ -218,7 +218,7 @@ Public Class frmMainForm
             Else
                 ' Status is DBNull for a row never marked, so there is nothing to compare with or
                 ' clear; only the new state is set.
-                If iCurrVal <= iArmor Then
+                If iCurrVal <= iBloodied Then
                     SetTableStatus(iRow, "Bloodied!")
                     HistoryEcho(sName & " is now bloodied!")
                 End If
@@ -284,7 +284,7 @@ Public Class frmMainForm
         tblContent.Item("colInit", iRow).Value = 0D
     End Sub
 
-    Private Sub frmMulti_Leave(ByVal sender As System.Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles MyBase.Closing
+    Private Sub frmMainForm_Closing(ByVal sender As System.Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles MyBase.Closing
         ' Saves pending edits when the form closes; with no rows there is nothing to save.
         If tblContent.Rows.Count > 0 Then
             ' Mono's form does not validate the grid on close, so a cell still in edit is committed here.

@@ -1,7 +1,7 @@
 Imports System.Data.OleDb
 
 Public Class frmSelectEncounter
-    Private dbcAcceessDB As New DataAccess
+    Private dbcAccessDB As New DataAccess
 
     Private cn As OleDbConnection
     Private cmd As OleDbCommand
