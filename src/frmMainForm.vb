@@ -11,7 +11,7 @@ Public Class frmMainForm
     Private bDEV As Boolean = False
     Private sBACKUP As String = "~dnd4edm.tmp"
     Private sDBName As String = "DnD4e_DM.mdb"
-    Private sAppPath As String = Application.StartupPath.ToString
+    Private sAppPath As String = Application.StartupPath
     Public sDATABASE As String = String.Empty
     Public sTABLE As String = String.Empty
     Private sROOT_TABLE As String = "tblEncounters"
@@ -246,7 +246,7 @@ Public Class frmMainForm
     Private Sub tblContent_CellEndEdit(ByVal sender As Object, ByVal e As System.Windows.Forms.DataGridViewCellEventArgs) Handles tblContent.CellEndEdit
         Dim iRow As Integer = e.RowIndex
         Dim iCol As Integer = e.ColumnIndex
-        Dim sCol As String = tblContent.Columns(iCol).Name.ToString
+        Dim sCol As String = tblContent.Columns(iCol).Name
 
         Select Case (sCol)
             Case "colHPTot"
@@ -280,7 +280,7 @@ Public Class frmMainForm
     End Sub
 
     Private Sub tblContent_DefaultValuesNeeded(ByVal sender As Object, ByVal e As System.Windows.Forms.DataGridViewRowEventArgs) Handles tblContent.DefaultValuesNeeded
-        Dim iRow As Object = e.Row.Index
+        Dim iRow As Integer = e.Row.Index
         tblContent.Item("colInit", iRow).Value = 0D
     End Sub
 
@@ -505,7 +505,7 @@ Public Class frmMainForm
         Dim sSelectCMD As String = "SELECT * FROM " & sQuotedTable
         Dim sInsertCMD As String
         Dim sUpdateCMD As String
-        Dim sDeleteCMD
+        Dim sDeleteCMD As String
 
         dbaMyDBAdapter = New OleDbDataAdapter(sSelectCMD, dbcMyDBConnection)
 
@@ -956,7 +956,7 @@ Public Class frmMainForm
     End Sub
 
     Private Sub InitSet(ByVal newInit As Decimal, ByVal iRow As Integer)
-        tblContent.Item("colInit", iRow).Value = CDec(newInit)
+        tblContent.Item("colInit", iRow).Value = newInit
     End Sub
 
     ''' <summary>
@@ -1088,7 +1088,7 @@ Public Class frmMainForm
                 End Select
             End While
         Catch ex As Exception
-            MsgBox("XML Import Failed:" & vbCrLf & ex.Message.ToString, MsgBoxStyle.Information, "XML Error")
+            MsgBox("XML Import Failed:" & vbCrLf & ex.Message, MsgBoxStyle.Information, "XML Error")
         End Try
         xmlContent.Close()
     End Sub

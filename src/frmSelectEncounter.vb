@@ -23,7 +23,7 @@ Public Class frmSelectEncounter
             Me.DialogResult = Windows.Forms.DialogResult.OK
             ' Rebuilds the table name by reversing the display mapping in GetEncounters, so
             ' "Goblin Ambush" becomes "tblGoblin_Ambush".
-            frmMainForm.sTABLE = ("tbl" & lvEncounters.SelectedItems(0).Text.ToString.Replace(" ", "_"))
+            frmMainForm.sTABLE = "tbl" & lvEncounters.SelectedItems(0).Text.Replace(" ", "_")
         Else : Me.DialogResult = Windows.Forms.DialogResult.Cancel
         End If
         Me.Close()
