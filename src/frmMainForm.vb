@@ -112,11 +112,9 @@ Public Class frmMainForm
 
     Private Sub GetArguments()
         Dim sArray As String() = Environment.GetCommandLineArgs
-        Dim inArrayLength As Integer
         ' The first argument is the program path; My.Application.CommandLineArgs below leaves it
         ' out.
         If sArray.Length > 1 Then
-            inArrayLength = sArray.Length
             For Each sData As String In My.Application.CommandLineArgs
                 If sData = "-d" Or sData = "--debug" Then bDEBUG = True
                 If sData = "-c" Or sData = "--nocolor" Then bCOLORS = False
@@ -509,7 +507,6 @@ Public Class frmMainForm
 
         dbaMyDBAdapter = New OleDbDataAdapter(sSelectCMD, dbcMyDBConnection)
 
-        sSelectCMD = "SELECT * FROM " & sQuotedTable
         ' Jet binds OLE DB parameters by position, not by name, so each Add below must stay in the
         ' same order as its marker in the SQL text.
         sInsertCMD = "INSERT INTO " & sQuotedTable & " (colName, colTurn, colStatus, colHPCurr, colHPTot, colHPChange, colEffects, colInit) VALUES (@Name, @Turn, @Status, @HPCurr, @HPTot, @HPChange, @Effects, @Init)"
@@ -619,13 +616,12 @@ Public Class frmMainForm
         ' parameter.
         Dim sQuery As String = "UPDATE " & sROOT_TABLE & " SET LastAccessed='" & Now() & "' WHERE TableName=?"
         Dim dbcQuery As OleDbCommand
-        Dim nResults As Integer
 
         Try
             dbcQuery = New OleDbCommand(sQuery, dbcMyDBConnection)
             dbcQuery.Parameters.AddWithValue("@TableName", If(sTABLE, String.Empty))
             MyDBConnect()
-            nResults = dbcQuery.ExecuteNonQuery()
+            dbcQuery.ExecuteNonQuery()
             MyDBDisconnect()
         Catch ex As Exception
             Dim iErrorNumber As Integer = Err.Number
@@ -636,13 +632,12 @@ Public Class frmMainForm
     Private Sub MyDBRootLastModifiedUpdate()
         Dim sQuery As String = "UPDATE " & sROOT_TABLE & " SET LastModified='" & Now() & "', LastAccessed='" & Now() & "' WHERE TableName=?"
         Dim dbcQuery As OleDbCommand
-        Dim nResults As Integer
 
         Try
             dbcQuery = New OleDbCommand(sQuery, dbcMyDBConnection)
             dbcQuery.Parameters.AddWithValue("@TableName", If(sTABLE, String.Empty))
             MyDBConnect()
-            nResults = dbcQuery.ExecuteNonQuery()
+            dbcQuery.ExecuteNonQuery()
             MyDBDisconnect()
         Catch ex As Exception
             Dim iErrorNumber As Integer = Err.Number
@@ -1040,7 +1035,7 @@ Public Class frmMainForm
         Dim xmlContent As New XmlTextReader(filename)
         ' With no resolver, external DTDs and entities named in the file are not fetched.
         xmlContent.XmlResolver = Nothing
-        Dim iRowNumber As Integer, iCounterRow As Integer = 0, iCounterCol As Integer = 0
+        Dim iRowNumber As Integer
         Dim sGetAttribute As String
         ' The grid is cleared before reading, so a file that fails part way leaves only the rows
         ' read so far.
