@@ -43,7 +43,7 @@ Public Class frmNewCharacter
         Me.Close()
     End Sub
 
-    'Me function adds a character to the char. stable
+    'This function adds a character to the character table
     'Returns: SUCCESS! on success, else an error message
     Private Function AddCharacter() As String
         Dim sTABLE_NAME As String = String.Empty
